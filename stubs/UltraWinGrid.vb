@@ -200,6 +200,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Private ReadOnly sortKeys As New List(Of (Key As String, Descending As Boolean))
         Private ReadOnly groupKeys As New List(Of String)
         Private ReadOnly cellFormat As New StringFormat With {.Trimming = StringTrimming.EllipsisCharacter, .FormatFlags = StringFormatFlags.NoWrap}
+        Private ReadOnly rowOrder As IComparer(Of UltraGridRow) = Comparer(Of UltraGridRow).Create(AddressOf Compare)
         Private table As DataTable
         Private _rows As New RowsCollection With {.Grid = Me}
         Private dragKey As String
@@ -273,8 +274,7 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         Private Sub Rebuild()
-            Dim data = table.Rows.Cast(Of DataRow)().Select(Function(d) New UltraGridRow(Me, d, Nothing)).ToList()
-            _rows = Group(data.OrderBy(Function(r) r, Comparer(Of UltraGridRow).Create(AddressOf Compare)), 0)
+            _rows = Group(table.Rows.Cast(Of DataRow)().Select(Function(d) New UltraGridRow(Me, d, Nothing)).OrderBy(Function(r) r, rowOrder).ToList(), 0)
             activeRow = Nothing
             Fire(_rows, True, True)
         End Sub
@@ -315,7 +315,7 @@ Namespace Infragistics.Win.UltraWinGrid
                     SortRows(row.ChildBands(0).Rows)
                 Next
             Else
-                Dim sorted = rows.OrderBy(Function(r) r, Comparer(Of UltraGridRow).Create(AddressOf Compare)).ToList()
+                Dim sorted = rows.OrderBy(Function(r) r, rowOrder).ToList()
                 rows.Clear()
                 rows.AddRange(sorted)
             End If
