@@ -76,9 +76,9 @@ Public Class Form1
             Case True
 
 
-                Dim sBikeName As String = e.Row.Cells("Drug").Value.ToString
+                Dim sDrugName As String = e.Row.Cells("Drug").Value.ToString
                 ' A drug not listed here keeps whatever BackColor its appearance already had.
-                Select Case sBikeName
+                Select Case sDrugName
                     Case "Hydralazine"
                         e.Row.Appearance.BackColor = Color.PowderBlue
                     Case "Indocin"
