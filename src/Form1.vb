@@ -67,7 +67,7 @@ Public Class Form1
     End Sub
 
 
-    Private Sub initGroupBy(ByVal Sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs) Handles UltraGrid1.InitializeRow
+    Private Sub initRow(ByVal Sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs) Handles UltraGrid1.InitializeRow
 
         Debug.Print("InitializeRow")
 
