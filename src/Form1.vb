@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class Form1
 
 
@@ -71,7 +69,6 @@ Public Class Form1
 
         Debug.Print("InitializeRow")
 
-        Dim t As String = MethodBase.GetCurrentMethod().Name
         Select Case CheckBox1.Checked
             Case True
 
