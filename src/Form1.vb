@@ -6,9 +6,8 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Debug.Print("#######")
-        Dim dtTest As DataTable = GetTable()
         ' Binding the table fires InitializeRow for each row, which applies the colouring.
-        UltraGrid1.DataSource = dtTest
+        UltraGrid1.DataSource = GetTable()
     End Sub
 
     ''' <summary>
@@ -181,8 +180,7 @@ Public Class Form1
             IsItGroupBy(ugRow)
 
         End While
-        Dim dtTest As DataTable = GetTable()
-        UltraGrid1.DataSource = dtTest
+        UltraGrid1.DataSource = GetTable()
 
     End Sub
     ''' <summary>
