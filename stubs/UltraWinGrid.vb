@@ -352,8 +352,15 @@ Namespace Infragistics.Win.UltraWinGrid
             Return list
         End Function
 
+        ' Each column is painted this wide, from the left edge.
+        Private ReadOnly Property CellWidth As Integer
+            Get
+                Return ClientSize.Width \ table.Columns.Count
+            End Get
+        End Property
+
         Private Function ColumnAt(x As Integer) As String
-            Return table.Columns(Math.Min(x * table.Columns.Count \ ClientSize.Width, table.Columns.Count - 1)).ColumnName
+            Return table.Columns(Math.Min(x \ CellWidth, table.Columns.Count - 1)).ColumnName
         End Function
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
@@ -363,10 +370,10 @@ Namespace Infragistics.Win.UltraWinGrid
             g.FillRectangle(New SolidBrush(DisplayLayout.GroupByBox.Appearance.BackColor), 0, 0, width, BoxHeight)
             g.DrawString(If(groupKeys.Count = 0, "Drag a column header here to group by that column", String.Join(" > ", groupKeys)), Font, SystemBrushes.ControlText, 4, 6)
             If table Is Nothing Then Return
-            Dim columns = table.Columns.Count, cellWidth = width \ columns, y = BoxHeight + HeaderHeight
+            Dim columns = table.Columns.Count, y = BoxHeight + HeaderHeight
             For i = 0 To columns - 1
-                ControlPaint.DrawButton(g, New Rectangle(i * cellWidth, BoxHeight, cellWidth, HeaderHeight), ButtonState.Normal)
-                g.DrawString(table.Columns(i).ColumnName, Font, SystemBrushes.ControlText, i * cellWidth + 3, BoxHeight + 3)
+                ControlPaint.DrawButton(g, New Rectangle(i * CellWidth, BoxHeight, CellWidth, HeaderHeight), ButtonState.Normal)
+                g.DrawString(table.Columns(i).ColumnName, Font, SystemBrushes.ControlText, i * CellWidth + 3, BoxHeight + 3)
             Next
             For Each line In Shown(_rows, 0)
                 Dim row = line.Row, back = row.Appearance.BackColor
@@ -377,7 +384,7 @@ Namespace Infragistics.Win.UltraWinGrid
                     g.DrawString(If(row.IsExpanded, "- ", "+ ") & row.Description, Font, Brushes.Black, line.Level * Indent + 3, y + 2)
                 Else
                     For i = 0 To columns - 1
-                        g.DrawString(row.Cells(table.Columns(i).ColumnName).Value.ToString, Font, Brushes.Black, New RectangleF(i * cellWidth + 3, y + 2, cellWidth - 4, RowHeight - 2), cellFormat)
+                        g.DrawString(row.Cells(table.Columns(i).ColumnName).Value.ToString, Font, Brushes.Black, New RectangleF(i * CellWidth + 3, y + 2, CellWidth - 4, RowHeight - 2), cellFormat)
                     Next
                 End If
                 If row Is activeRow Then ControlPaint.DrawFocusRectangle(g, New Rectangle(0, y, width, RowHeight))
